@@ -1,7 +1,7 @@
 Imports System.Drawing.Drawing2D
 
 Public Class frmAbout
-    Dim RenegadeColors As RenegadeColorsClass
+    Dim RenegadeColors As New RenegadeColorsClass
 
     'Window-moving variables
     Dim dragging As Boolean
@@ -64,6 +64,14 @@ Public Class frmAbout
         ControlChars.NewLine & "for always being there to help me" & _
         ControlChars.NewLine & "*The Beta testers" & _
         ControlChars.NewLine & "For just being so awesome and helpful."
+    End Sub
+
+    Private Sub frmAbout_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+        ' A left press in the title bar starts dragging the form.
+        If e.Button = Windows.Forms.MouseButtons.Left AndAlso e.Location.Y <= 20 Then
+            dragging = True
+            start_point = New Point(e.X, e.Y)
+        End If
     End Sub
 
     Private Sub frmAbout_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp

@@ -19,7 +19,7 @@ Partial Public Class frmMain
     ''' Startup order matters: the file check creates RBINI before Load_Settings reads through it.
     ''' Auto-login runs last, after the tray items and flags are set.
     ''' </summary>
-    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Set the form name
         Me.Text = String.Format("DaldeDor v{0}b", Version)
         'Set Exit State
@@ -84,7 +84,7 @@ Partial Public Class frmMain
     ''' system or Application.Exit closes first, then Exits, then TrayExits. Anything else is the
     ''' xClose button or Alt+F4, which is cancelled and hidden instead.
     ''' </summary>
-    Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         'Handles xClose Button Call and Alt+F4
         'Check for an irregular window close
         If e.CloseReason = CloseReason.WindowsShutDown Or e.CloseReason = CloseReason.TaskManagerClosing Or e.CloseReason = CloseReason.ApplicationExitCall Then
@@ -167,7 +167,7 @@ Partial Public Class frmMain
     End Sub
 #End Region
 
-    Private Sub frmMain_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub frmMain_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Dim MyGraphics As Graphics = e.Graphics
         Dim myPen As New Pen(cLineColor, 3)
         Dim myPen2 As New Pen(Color.FromArgb(255, 174, 40), 3)

@@ -271,7 +271,7 @@ Partial Public Class frmMain
     Private Sub pbClose_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbClose.MouseLeave
         pbClose.Image = picClose
     End Sub
-    Private Sub frmMain_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub frmMain_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
         If e.Button = MouseButtons.Left Then
             ' A release only ends the drag within the top 20 pixels, the title strip.
             If e.Location.Y <= 20 Then
@@ -279,7 +279,7 @@ Partial Public Class frmMain
             End If
         End If
     End Sub
-    Private Sub frmMain_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub frmMain_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
         If dragging = True Then
             Dim pnt As New Point(e.X, e.Y)
             Dim target_point As Point = Me.PointToScreen(pnt)
@@ -287,6 +287,14 @@ Partial Public Class frmMain
             ' (500,300) and start_point (40,10), the form moves to (460,290).
             Dim NewPoint As New Point(target_point.X - start_point.X, target_point.Y - start_point.Y)
             Me.Location = NewPoint
+        End If
+    End Sub
+    Private Sub gbLogin_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gbLogin.MouseDown, gbBuddyList.MouseDown
+        ' A left press in the 20-pixel title strip starts a drag; the panels fill the form, so
+        ' their points are the form's.
+        If e.Button = MouseButtons.Left AndAlso e.Location.Y <= 20 Then
+            dragging = True
+            start_point = New Point(e.X, e.Y)
         End If
     End Sub
     Private Sub gbLogin_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gbLogin.MouseUp

@@ -613,13 +613,4 @@ Start_Code:
         SignedIn = False
     End Sub
 
-#Region "Socket Form Info"
-
-    Private Delegate Sub onConnect_Delegate()
-    Private Delegate Sub onDisconnect_Delegate()
-    Private Delegate Sub onData_Arrival_Delegate(ByVal data As String)
-    Private Delegate Sub onError_Delegate(ByVal Description As String)
-
-#End Region
-
 End Class

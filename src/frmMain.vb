@@ -157,4 +157,19 @@ Partial Public Class frmMain
     Private txtPassText As String
     Private txtSerialText As String
 
+    Public Sub New()
+        InitializeComponent()
+        Sock = New SocketsClient
+        WOLBuddies = New ArrayList
+        BuddyCheck = New ArrayList
+        Buddies = New ArrayList
+        Blocks = New ArrayList
+        ' One empty slot: the form Remove_Null_Pages leaves when no page window is open.
+        ReDim Pages(0)
+        RenegadeColors = New RenegadeColorsClass
+        AboutForm = New frmAbout
+        SettingsForm = New frmSettings
+        RawForm = New frmRawData
+    End Sub
+
 End Class

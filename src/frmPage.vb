@@ -6,7 +6,7 @@ Imports System.Runtime.InteropServices
 Public Class frmPage
     Public ChattingTo As String
 
-    Private RenegadeColors As RenegadeColorsClass
+    Private RenegadeColors As New RenegadeColorsClass
 
     'Windows API Declarations
     Public Structure FLASHWINFO
@@ -57,6 +57,13 @@ Public Class frmPage
 
     Private dragging As Boolean
     Private start_point As Point
+
+    Private Sub frmPage_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+        If e.Button = Windows.Forms.MouseButtons.Left AndAlso e.Location.Y <= 20 Then
+            Me.dragging = True
+            Me.start_point = New Point(e.X, e.Y)
+        End If
+    End Sub
 
     Private Sub frmPage_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
         If e.Button = Windows.Forms.MouseButtons.Left Then
@@ -126,7 +133,7 @@ Public Class frmPage
         End If
         txtSend.Focus()
     End Sub
-    Private Sub txtSend_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtSend_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtSend.KeyPress
         ' Enter is swallowed so no line break is typed, then it sends like the button.
         If e.KeyChar = ControlChars.Cr Then
             e.Handled = True
@@ -134,7 +141,7 @@ Public Class frmPage
         End If
     End Sub
 
-    Private Sub txtSend_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtSend_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSend.TextChanged
         ' Also catches pasted text: 205 characters are cut to the first 199 with a beep. Setting
         ' Text raises TextChanged again, but at 199 it stops.
         If txtSend.Text.Length > 199 Then
