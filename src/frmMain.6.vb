@@ -504,7 +504,7 @@ Partial Public Class frmMain
 
         If MessageBox.Show("Are you sure you want to BLOCK " & strBuddy & "?", "Block Confirmation", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
             ' The node is taken out of its current group before Add_Block runs.
-            tvBuddy.Nodes.Remove(tvBuddy.SelectedNode)
+            tvBuddy.SelectedNode.Remove()
             Add_Block(LCase(strBuddy))
         End If
     End Sub
