@@ -33,10 +33,12 @@ Public Class SocketsClient
 
     Private Sub Run(ByVal Host As String, ByVal Port As Integer)
         Dim c As New TcpClient
+        Dim s As NetworkStream
         Try
             Client = c
             c.Connect(Host, Port)
-            Stream = c.GetStream()
+            s = c.GetStream()
+            Stream = s
         Catch ex As SocketException
             Client = Nothing
             If Not Closing Then RaiseEvent onError(ex.Message)
@@ -46,7 +48,7 @@ Public Class SocketsClient
         Dim buffer(4095) As Byte
         Try
             Do
-                Dim count As Integer = Stream.Read(buffer, 0, buffer.Length)
+                Dim count As Integer = s.Read(buffer, 0, buffer.Length)
                 If count <= 0 Then Exit Do
                 Dim block(count - 1) As Byte
                 Array.Copy(buffer, block, count)

@@ -25,6 +25,16 @@ Public Module Harness
         AddHandler answerer.Tick, AddressOf AnswerDialogs
         answerer.Start()
         StartServer()
+        ' A crash must not leave the stand-in holding the port.
+        AddHandler AppDomain.CurrentDomain.UnhandledException, Sub() Server.Kill()
+        Try
+            Return RunTests(args)
+        Finally
+            Server.Kill()
+        End Try
+    End Function
+
+    Private Function RunTests(ByVal args() As String) As Integer
         Dim run, failed As Integer
         For Each m As MethodInfo In GetType(Harness).Assembly.GetTypes().SelectMany(Function(t) t.GetMethods()).Where(Function(x) x.IsDefined(GetType(TestAttribute), False))
             If args.Length > 0 AndAlso Not m.Name.Contains(args(0)) Then Continue For
@@ -40,7 +50,6 @@ Public Module Harness
                 TearDown()
             End Try
         Next
-        Server.Kill()
         Console.WriteLine("{0} of {1} tests passed", run - failed, run)
         Return If(failed = 0 AndAlso run > 0, 0, 1)
     End Function

@@ -129,7 +129,7 @@ Public Module LoginPanelTests
         Raise(f.TrayNotifyIcon, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
         Check(f.Visible, "a double-click on the tray icon brings it back")
         Click(f.pbMin)
-        Equal(FormWindowState.Minimized, f.WindowState, "the minimize button")
+        WaitFor(Function() f.WindowState = FormWindowState.Minimized, "the minimize button")
     End Sub
 
     <Test> Public Sub Windows_DragByTheirTitleStrip()

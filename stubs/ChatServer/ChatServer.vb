@@ -34,6 +34,8 @@ Module ChatServer
             End If
         Next
         Dim listener As New TcpListener(IPAddress.Loopback, port)
+        ' So that a restart need not wait for the last run's closed connections.
+        listener.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
         listener.Start()
         Console.WriteLine("listening on 127.0.0.1:{0} with {1} accounts", port, Accounts.Count)
         Do
