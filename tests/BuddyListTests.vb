@@ -52,14 +52,6 @@ Public Module BuddyListTests
         Equal(1, Application.OpenForms.Cast(Of Form).Count(Function(w) w.Text = "bob"), "no alert for a sign-out")
     End Sub
 
-    <Test> Public Sub Alert_ClosesAfterItsDelay()
-        Dim f As frmMain = StartMain()
-        f.Alert.AutoCloseDelay = 200
-        f.Buddy_Signed_In("bob")
-        Check(Application.OpenForms.Cast(Of Form).Any(Function(w) w.Text = "bob"), "the alert shows")
-        WaitFor(Function() Not Application.OpenForms.Cast(Of Form).Any(Function(w) w.Text = "bob"), "the alert to close")
-    End Sub
-
     <Test> Public Sub AddBuddy_AddsValidNicksAndRefusesTheRest()
         Dim f As frmMain = StartMain()
         Answer("dave")

@@ -172,11 +172,15 @@ Public Module Harness
         If value Is Nothing Then ini.DeleteKeyandValue(section, key) Else ini.WriteString(section, key, value)
     End Sub
 
-    ''' <summary>Fills the login panel and presses the login button.</summary>
-    Public Sub SignIn(ByVal f As frmMain, ByVal nick As String, ByVal pass As String, ByVal serial As String)
+    Public Sub Fill(ByVal f As frmMain, ByVal nick As String, ByVal pass As String, ByVal serial As String)
         f.txtNick.Text = nick
         f.txtPass.Text = pass
         f.txtSerial.Text = serial
+    End Sub
+
+    ''' <summary>Fills the login panel and presses the login button.</summary>
+    Public Sub SignIn(ByVal f As frmMain, ByVal nick As String, ByVal pass As String, ByVal serial As String)
+        Fill(f, nick, pass, serial)
         Click(f.pbLogin)
     End Sub
 

@@ -38,11 +38,40 @@ Public Module LoginPanelTests
         Check(f.Settings.ShowPageTimestamp AndAlso Not f.Settings.MaskSerial, "keys before msgsnd applied, keys after it not")
     End Sub
 
+    <Test> Public Sub Settings_DefAndFlagRules()
+        ' At load: a flag without a value, a value without its flag, and an invalid value are reset.
+        SetIni("BuddySettings.ini", "general", "savenick", "1")
+        SetIni("BuddySettings.ini", "general", "pass", "alice123")
+        SetIni("BuddySettings.ini", "general", "serial", "12345")
+        SetIni("BuddySettings.ini", "general", "saveserial", "1")
+        Dim f As frmMain = StartMain()
+        Equal("0 DEF 0 DEF 0 DEF", String.Join(" ", {"savenick", "nick", "savepass", "pass", "saveserial", "serial"}.Select(Function(k) Ini("BuddySettings.ini", "general", k))), "after loading")
+        Check(f.txtPass.Text = "" AndAlso f.txtSerial.Text = "" AndAlso Not f.cbRS.Enabled, "nothing restored")
+        ' At save: a flag whose value is empty is written back off.
+        f.Settings.SaveLoginNick = True
+        f.Settings.Nick = ""
+        f.Settings.SaveLoginPass = True
+        f.Settings.Password = "alice123"
+        f.Save_Settings()
+        Equal("0 DEF 1 alice123", String.Join(" ", {"savenick", "nick", "savepass", "pass"}.Select(Function(k) Ini("BuddySettings.ini", "general", k))), "after saving")
+    End Sub
+
+    <Test> Public Sub IniFile_MissingFileSectionOrKeyGivesTheDefault()
+        Dim ini As New IniFile(Path.Combine(CurDir(), "new.ini"))
+        Equal("d", ini.GetString("general", "x", "d"), "a missing file")
+        ini.WriteString("general", "x", "1")
+        ini.WriteString("2", "nick", "bob")
+        ini.WriteString("general", "y", "2")
+        Equal("[general]|x=1|y=2|[2]|nick=bob", String.Join("|", File.ReadAllLines("new.ini")), "the file written")
+        Equal("d|d|1", ini.GetString("3", "x", "d") & "|" & ini.GetString("general", "z", "d") & "|" & ini.GetString("GENERAL", "X", "d"), "a missing section, a missing key, another case")
+        ini.DeleteKeyandValue("general", "x")
+        ini.DeleteSection("2")
+        Equal("[general]|y=2", String.Join("|", File.ReadAllLines("new.ini")), "after the deletes")
+    End Sub
+
     <Test> Public Sub LoginCheckboxes_WriteTheirKeys()
         Dim f As frmMain = StartMain()
-        f.txtNick.Text = "alice"
-        f.txtPass.Text = "alice123"
-        f.txtSerial.Text = Serial
+        Fill(f, "alice", "alice123", Serial)
         For Each cb As CheckBox In {f.cbRN, f.cbRP, f.cbRS, f.cbSMI, f.cbMaskSerial}
             Click(cb)
         Next
@@ -64,9 +93,7 @@ Public Module LoginPanelTests
 
     <Test> Public Sub LoginFields_ClearingOrCuttingResetsTheirKeys()
         Dim f As frmMain = StartMain()
-        f.txtNick.Text = "alice"
-        f.txtPass.Text = "alice123"
-        f.txtSerial.Text = Serial
+        Fill(f, "alice", "alice123", Serial)
         For Each cb As CheckBox In {f.cbRN, f.cbRP, f.cbRS}
             Click(cb)
         Next

@@ -4,6 +4,10 @@ Public Module PageTests
         Return Application.OpenForms.OfType(Of frmPage).SingleOrDefault(Function(p) p.ChattingTo = nick)
     End Function
 
+    Private Sub DoubleClick(ByVal f As frmMain, ByVal node As TreeNode)
+        Raise(f.tvBuddy, "OnNodeMouseDoubleClick", New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 2, 0, 0))
+    End Sub
+
     Private Function SignInWithCarolOnline(ByVal carol As Peer) As frmMain
         SetIni("Buddies.ini", "general", "buddies", "1")
         SetIni("Buddies.ini", "1", "nick", "carol")
@@ -18,11 +22,11 @@ Public Module PageTests
         Try
             Dim f As frmMain = SignInWithCarolOnline(carol)
             Dim node As TreeNode = f.tvBuddy.Nodes("nOnline").Nodes("chncarol")
-            Raise(f.tvBuddy, "OnNodeMouseDoubleClick", New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 2, 0, 0))
+            DoubleClick(f, node)
             Dim page As frmPage = PageFor("carol")
             Check(page IsNot Nothing AndAlso page.Visible, "the window opens")
             Equal("Chatting with carol | DaldeDor v" & f.Version, page.Text, "the title")
-            Raise(f.tvBuddy, "OnNodeMouseDoubleClick", New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 2, 0, 0))
+            DoubleClick(f, node)
             Equal(1, Application.OpenForms.OfType(Of frmPage).Count(), "windows after asking again")
         Finally
             carol.Close()
@@ -82,13 +86,13 @@ Public Module PageTests
         Try
             Dim f As frmMain = SignInWithCarolOnline(carol)
             Dim node As TreeNode = f.tvBuddy.Nodes("nOnline").Nodes("chncarol")
-            Raise(f.tvBuddy, "OnNodeMouseDoubleClick", New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 2, 0, 0))
+            DoubleClick(f, node)
             Dim page As frmPage = PageFor("carol")
             Click(page.pbMin)
             WaitFor(Function() page.WindowState = FormWindowState.Minimized, "the minimize button")
             Click(page.pbClose)
             Check(page.IsDisposed, "the close button closes it")
-            Raise(f.tvBuddy, "OnNodeMouseDoubleClick", New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 2, 0, 0))
+            DoubleClick(f, node)
             Dim pages As frmPage() = CType(Priv(f, "Pages"), frmPage())
             Check(pages.Length = 1 AndAlso pages(0) Is PageFor("carol"), "the new window takes the freed slot")
         Finally

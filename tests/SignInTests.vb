@@ -15,9 +15,7 @@ Public Module SignInTests
 
     <Test> Public Sub SignIn_FromTheTrayAndAutomaticallyAtStart()
         Dim f As frmMain = StartMain()
-        f.txtNick.Text = "alice"
-        f.txtPass.Text = "alice123"
-        f.txtSerial.Text = Serial
+        Fill(f, "alice", "alice123", Serial)
         f.tmnuSignin.PerformClick()
         WaitFor(Function() f.gbBuddyList.Visible, "the tray's sign-in")
         f.tmnuSignOut.PerformClick()
