@@ -4,7 +4,6 @@
 ' accounts file, one account a line: nick, the apgar form of the password, serial, and the nick's
 ' server-side buddy list joined by ` (or - for none). Every line received is logged to the console.
 ' Usage: ChatServer.exe [accounts file] [port] [seconds between PINGs]
-Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Threading

@@ -4,9 +4,6 @@
 ' itself after AutoCloseDelay milliseconds when AutoClose is True, and a click on its text raises
 ' DesktopAlertLinkClicked with the WindowInfo it was shown with.
 Imports System.ComponentModel
-Imports System.Drawing
-Imports System.IO
-Imports System.Windows.Forms
 
 Namespace Infragistics.Win
     Public Enum DefaultableBoolean
