@@ -8,7 +8,7 @@ Public Module PageTests
         Raise(f.tvBuddy, "OnNodeMouseDoubleClick", New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 2, 0, 0))
     End Sub
 
-    Private Function SignInWithCarolOnline(ByVal carol As Peer) As frmMain
+    Private Function SignInWithCarolOnline() As frmMain
         SetIni("Buddies.ini", "general", "buddies", "1")
         SetIni("Buddies.ini", "1", "nick", "carol")
         Dim f As frmMain = StartMain()
@@ -20,7 +20,7 @@ Public Module PageTests
     <Test> Public Sub Open_OneWindowPerBuddy()
         Dim carol As Peer = Peer.Carol()
         Try
-            Dim f As frmMain = SignInWithCarolOnline(carol)
+            Dim f As frmMain = SignInWithCarolOnline()
             Dim node As TreeNode = f.tvBuddy.Nodes("nOnline").Nodes("chncarol")
             DoubleClick(f, node)
             Dim page As frmPage = PageFor("carol")
@@ -36,7 +36,7 @@ Public Module PageTests
     <Test> Public Sub Send_ShowsTheLineAndSendsAPage()
         Dim carol As Peer = Peer.Carol()
         Try
-            Dim f As frmMain = SignInWithCarolOnline(carol)
+            Dim f As frmMain = SignInWithCarolOnline()
             f.tmnuChat.Enabled = True
             f.tvBuddy.SelectedNode = f.tvBuddy.Nodes("nOnline").Nodes("chncarol")
             f.tmnuChat.PerformClick()
@@ -65,7 +65,7 @@ Public Module PageTests
         Dim carol As Peer = Peer.Carol()
         Dim bob As Peer = Peer.Bob()
         Try
-            Dim f As frmMain = SignInWithCarolOnline(carol)
+            Dim f As frmMain = SignInWithCarolOnline()
             bob.Send("PAGE alice:let me in")
             carol.Send("PAGE alice:hey: you there")
             WaitFor(Function() PageFor("carol") IsNot Nothing, "carol's window")
@@ -84,7 +84,7 @@ Public Module PageTests
     <Test> Public Sub PageWindow_MinimizesClosesAndFreesItsSlot()
         Dim carol As Peer = Peer.Carol()
         Try
-            Dim f As frmMain = SignInWithCarolOnline(carol)
+            Dim f As frmMain = SignInWithCarolOnline()
             Dim node As TreeNode = f.tvBuddy.Nodes("nOnline").Nodes("chncarol")
             DoubleClick(f, node)
             Dim page As frmPage = PageFor("carol")
