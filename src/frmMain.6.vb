@@ -290,11 +290,12 @@ Partial Public Class frmMain
         End If
     End Sub
     Private Sub gbLogin_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gbLogin.MouseDown, gbBuddyList.MouseDown
-        ' A left press in the 20-pixel title strip starts a drag; the panels fill the form, so
-        ' their points are the form's.
-        If e.Button = MouseButtons.Left AndAlso e.Location.Y <= 20 Then
+        ' A left press in the 20-pixel title strip starts a drag. The point is taken from the
+        ' pointer, as Mono hands on a press on a disabled field in the field's own coordinates.
+        Dim pnt As Point = Me.PointToClient(MousePosition)
+        If e.Button = MouseButtons.Left AndAlso pnt.Y <= 20 Then
             dragging = True
-            start_point = New Point(e.X, e.Y)
+            start_point = pnt
         End If
     End Sub
     Private Sub gbLogin_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gbLogin.MouseUp

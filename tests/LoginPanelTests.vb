@@ -169,10 +169,13 @@ Public Module LoginPanelTests
         For Each target As Object() In New Object()() {New Object() {f, f.gbLogin}, New Object() {about, about}, New Object() {page, page}}
             Dim form As Form = CType(target(0), Form)
             Dim start As Point = form.Location
-            ' A press below the strip does not drag.
-            Raise(target(1), "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 10, 40, 0))
+            ' A press below the strip does not drag, also when Mono hands it on from a disabled
+            ' field in the field's own coordinates (main form).
+            Cursor.Position = form.PointToScreen(New Point(10, 40))
+            Raise(target(1), "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 10, If(form Is f, 10, 40), 0))
             Raise(target(1), "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 40, 70, 0))
             Equal(start, form.Location, form.Name & " after a press below the strip")
+            Cursor.Position = form.PointToScreen(New Point(10, 10))
             Raise(target(1), "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0))
             Raise(target(1), "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 40, 30, 0))
             Equal(New Point(start.X + 30, start.Y + 20), form.Location, form.Name & " dragged")
