@@ -224,9 +224,9 @@ Partial Public Class frmMain
         If strBuddy <> LCase(Settings.Nick) Then
             strBuddyCount = INIRead("general", "buddies", CurDir() & "\Buddies.ini")
             If strBuddyCount <> "(none)" Then
-                ' When strExtendedBuddies holds at most one character, the new nick replaces
-                ' it instead of being appended after a backtick.
-                If strExtendedBuddies.Length > 1 Then
+                ' The first nick replaces the "(none)" placeholder instead of being appended
+                ' after a backtick.
+                If strExtendedBuddies <> "(none)" Then
                     strExtendedBuddies = strExtendedBuddies & "`" & strBuddy
                 Else
                     strExtendedBuddies = strBuddy
@@ -284,6 +284,8 @@ Partial Public Class frmMain
                                     If strX = "`" Then
                                         strExtendedBuddies = strExtendedBuddies.Remove(Len(strExtendedBuddies) - 1, 1)
                                     End If
+                                Else
+                                    strExtendedBuddies = "(none)"
                                 End If
                             Else
                                 MsgBox("Remove_Buddy Error - buddy not found in tmp array.", MsgBoxStyle.Critical, "Add Buddy Error")

@@ -275,6 +275,13 @@ Partial Public Class frmMain
                                             For i = BuddyCheck.Count - 1 To 0 Step -1
                                                 Send(String.Format("FINDUSEREX {0} 0", BuddyCheck(i).ToString))
                                             Next
+                                        Else
+                                            ' Both lists are empty: the pass ends here, and the
+                                            ' refresh runs so that a buddy added later is checked.
+                                            CanAddBuddies = True
+                                            Get_Buddy_Status = False
+                                            tmrCheckBuddies.Enabled = True
+                                            tmrCheckBuddies.Start()
                                         End If
                                     End If
                                 End If

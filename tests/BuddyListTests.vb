@@ -79,6 +79,43 @@ Public Module BuddyListTests
         Equal(seen + 1, Dialogs.Count, "Cancel asks nothing more")
     End Sub
 
+    <Test> Public Sub AddBuddy_WithNoBuddiesAtAll_IsAcceptedAndRefreshed()
+        Dim f As frmMain = StartMain()
+        SignIn(f, "carol", "carol123", "3333333333333333333333")
+        WaitFor(Function() f.gbBuddyList.Visible AndAlso ServerSaw("carol> GETBUDDY"), "carol's sign-in")
+        Pump(300)
+        f.tmrCheckBuddies.Interval = 200
+        Answer("alice", DialogResult.OK)
+        Click(f.btnAddBuddy)
+        Equal("alice has been aded to your buddy list.", LastDialog(), "the confirmation")
+        Dim alice As New Peer("alice", "aFsaaIBK", "1111111111111111111111")
+        Try
+            WaitFor(Function() Names(f, "nOnline") = "alice" AndAlso Application.OpenForms.Cast(Of Form).Any(Function(w) w.Text = "alice"), "alice online with an alert")
+        Finally
+            alice.Close()
+        End Try
+    End Sub
+
+    <Test> Public Sub AddAndDelete_KeepOnlyRealNicks()
+        Dim f As frmMain = StartMain()
+        SignInAlice(f)
+        f.tmrCheckBuddies.Interval = 200
+        Answer("carol", DialogResult.OK)
+        Click(f.btnAddBuddy)
+        WaitFor(Function() ServerSaw("alice> FINDUSEREX carol 0"), "a refresh that checks carol")
+        Check(Not ServerSaw("alice> FINDUSEREX (none)"), "no placeholder sent")
+        Raise(f.tvBuddy, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(f.tvBuddy.Nodes("nOffline").Nodes("chncarol"), MouseButtons.Right, 1, 0, 0))
+        Answer(DialogResult.Yes, DialogResult.OK)
+        f.tmnuDelete.PerformClick()
+        Equal("0", Ini("Buddies.ini", "general", "buddies"), "the count after the last delete")
+        Pump(1000)
+        Check(Not ServerSaw("alice> FINDUSEREX  0") AndAlso Not ServerSaw("alice> FINDUSEREX (none)"), "no empty nick sent")
+        Equal("bob", Names(f, "nOffline"), "the offline group")
+        f.tmnuSignOut.PerformClick()
+        SignInAlice(f)
+        WaitFor(Function() Names(f, "nOffline") = "bob", "the next sign-in")
+    End Sub
+
     <Test> Public Sub BuddyMenu_EnablesItemsByGroup()
         Dim carol As Peer = Peer.Carol()
         Try
