@@ -111,7 +111,11 @@ Public Module BuddyListTests
         Pump(1000)
         Check(Not ServerSaw("alice> FINDUSEREX  0") AndAlso Not ServerSaw("alice> FINDUSEREX (none)"), "no empty nick sent")
         Equal("bob", Names(f, "nOffline"), "the offline group")
+        ' No refresh may be pending at sign-out, or the next sign-in takes its replies for a refresh.
+        f.tmrCheckBuddies.Interval = 10000
+        Pump(300)
         f.tmnuSignOut.PerformClick()
+        WaitFor(Function() f.gbLogin.Visible, "the sign-out")
         SignInAlice(f)
         WaitFor(Function() Names(f, "nOffline") = "bob", "the next sign-in")
     End Sub

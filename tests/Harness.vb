@@ -200,7 +200,16 @@ Public Module Harness
                                               End Sub
         Server.Start()
         Server.BeginOutputReadLine()
-        WaitFor(Function() ServerSaw("listening"), "the chat-server stand-in")
+        ' Ready when it takes a connection: waiting for its first line has been seen to time out under Mono.
+        WaitFor(Function()
+                    Try
+                        Using probe As New Net.Sockets.TcpClient("127.0.0.1", 4010)
+                        End Using
+                        Return True
+                    Catch ex As Net.Sockets.SocketException
+                        Return False
+                    End Try
+                End Function, "the chat-server stand-in", 20)
     End Sub
 
     Public Sub StopServer()
