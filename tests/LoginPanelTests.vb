@@ -162,7 +162,7 @@ Public Module LoginPanelTests
     <Test> Public Sub Windows_DragByTheirTitleStrip()
         Dim f As frmMain = StartMain()
         f.mnuAbout.PerformClick()
-        Dim page As New frmPage With {.ChattingTo = "bob"}
+        Dim page As New frmPage With {.ChattingTo = "bob", .StartPosition = FormStartPosition.Manual, .Location = New Point(100, 100)}
         page.Show()
         Pump(200)
         Dim about As frmAbout = Application.OpenForms.OfType(Of frmAbout).Single()
