@@ -168,6 +168,8 @@ Public Module LoginPanelTests
         Dim about As frmAbout = Application.OpenForms.OfType(Of frmAbout).Single()
         For Each target As Object() In New Object()() {New Object() {f, f.gbLogin}, New Object() {about, about}, New Object() {page, page}}
             Dim form As Form = CType(target(0), Form)
+            ' Mono reports the place the window manager gave only some time after it is shown.
+            WaitFor(Function() form.Location = form.PointToScreen(Point.Empty), form.Name & "'s place")
             Dim start As Point = form.Location
             ' A press below the strip does not drag, also when Mono hands it on from a disabled
             ' field in the field's own coordinates (main form).
