@@ -136,10 +136,9 @@ Namespace Infragistics.Win.Misc
             AddHandler window.FormClosed, Sub() OpenWindows.Remove(window)
             If AutoClose <> DefaultableBoolean.False Then
                 Dim closer As New Timer With {.Interval = Math.Max(1, AutoCloseDelay)}
-                AddHandler closer.Tick, Sub()
-                                            closer.Dispose()
-                                            window.Close()
-                                        End Sub
+                ' Mono ignores Close while another modal form is active, so it is tried on each tick until the alert has closed.
+                AddHandler closer.Tick, Sub() window.Close()
+                AddHandler window.FormClosed, Sub() closer.Dispose()
                 closer.Start()
             End If
             window.Show()
