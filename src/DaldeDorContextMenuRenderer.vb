@@ -15,12 +15,13 @@ Public Class DaldeDorContextMenuRenderer
     Dim pRenBrown As New Pen(Color.FromArgb(73, 49, 11), 3)
     Dim bRenYellow As New SolidBrush(Color.FromArgb(254, 213, 40))
     Dim bRenBrown As New SolidBrush(Color.FromArgb(73, 49, 11))
+    Dim fRenText As New Font("Franklin Gothic Medium", 8.25!, FontStyle.Bold)
 
     Protected Overrides Sub OnRenderItemText(ByVal e As System.Windows.Forms.ToolStripItemTextRenderEventArgs)
-        MyBase.OnRenderItemText(e)
         e.TextColor = Color.FromArgb(254, 213, 40)
         e.ToolStrip.BackColor = Color.FromArgb(73, 49, 11)
-        e.TextFont = New Font("Franklin Gothic Medium", 8.25!, FontStyle.Bold)
+        e.TextFont = fRenText
+        MyBase.OnRenderItemText(e)
 
     End Sub
 
@@ -37,7 +38,9 @@ Public Class DaldeDorContextMenuRenderer
             If e.Item.Pressed Then
 
                 ' Pressed gives a translucent orange fill with alpha 100 of 255.
-                g.FillRectangle(New SolidBrush(Color.FromArgb(100, 255, 174, 40)), New Rectangle(0, 0, e.Item.Bounds.Width, e.Item.Bounds.Height))
+                Dim bPressed As New SolidBrush(Color.FromArgb(100, 255, 174, 40))
+                g.FillRectangle(bPressed, New Rectangle(0, 0, e.Item.Bounds.Width, e.Item.Bounds.Height))
+                bPressed.Dispose()
             Else
                 ' Hover without press gives only a yellow outline and no fill.
                 g.DrawRectangle(pRenYellow, New Rectangle(0, 0, e.Item.Bounds.Width, e.Item.Bounds.Height))

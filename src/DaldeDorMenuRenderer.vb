@@ -11,6 +11,7 @@ Public Class DaldeDorMenuRenderer
     ''' Each renderer builds its own colour set, so its pens and brushes belong to this instance.
     ''' </summary>
     Private RenegadeColors As New RenegadeColorsClass
+    Private fRenText As New Font("Franklin Gothic Medium", 8.25!, FontStyle.Bold)
 
     ''' <summary>
     ''' Every item's text is forced to bold yellow, whatever ForeColor and Font the item has. The
@@ -19,7 +20,7 @@ Public Class DaldeDorMenuRenderer
     Protected Overrides Sub OnRenderItemText(ByVal e As System.Windows.Forms.ToolStripItemTextRenderEventArgs)
         e.TextColor = Color.FromArgb(254, 213, 40)
         e.ToolStrip.BackColor = RenegadeColors.cBkColor
-        e.TextFont = New Font("Franklin Gothic Medium", 8.25!, FontStyle.Bold)
+        e.TextFont = fRenText
         MyBase.OnRenderItemText(e)
 
     End Sub
@@ -40,13 +41,17 @@ Public Class DaldeDorMenuRenderer
                     Case "mnuSettings"
                         g.DrawImage(My.Resources.menu_p1, New Rectangle(0, 0, e.Item.Bounds.Width, e.Item.Bounds.Height))
 
-                        g.FillRectangle(New SolidBrush(Color.FromArgb(100, 255, 174, 40)), New Rectangle(0, 0, e.Item.Bounds.Width, e.Item.Bounds.Height))
+                        Dim bPressed As New SolidBrush(Color.FromArgb(100, 255, 174, 40))
+                        g.FillRectangle(bPressed, New Rectangle(0, 0, e.Item.Bounds.Width, e.Item.Bounds.Height))
+                        bPressed.Dispose()
 
 
                     Case "mnuExit"
                         g.DrawImage(My.Resources.menu_p2, New Rectangle(0, 0, e.Item.Bounds.Width, e.Item.Bounds.Height))
 
-                        g.FillRectangle(New SolidBrush(Color.FromArgb(100, 255, 174, 40)), New Rectangle(0, 0, e.Item.Bounds.Width, e.Item.Bounds.Height))
+                        Dim bPressed As New SolidBrush(Color.FromArgb(100, 255, 174, 40))
+                        g.FillRectangle(bPressed, New Rectangle(0, 0, e.Item.Bounds.Width, e.Item.Bounds.Height))
+                        bPressed.Dispose()
                 End Select
 
             Else
@@ -56,13 +61,9 @@ Public Class DaldeDorMenuRenderer
                     Case "mnuSettings"
                         g.DrawImage(My.Resources.menu_p1, New Rectangle(0, 0, e.Item.Bounds.Width, e.Item.Bounds.Height))
 
-                        g.FillRectangle(RenegadeColors.bBkColor, New Rectangle(0, 0, e.Item.Bounds.Width, e.Item.Bounds.Height))
-
 
                     Case "mnuExit"
                         g.DrawImage(My.Resources.menu_p2, New Rectangle(0, 0, e.Item.Bounds.Width, e.Item.Bounds.Height))
-
-                        g.FillRectangle(RenegadeColors.bBkColor, New Rectangle(0, 0, e.Item.Bounds.Width, e.Item.Bounds.Height))
                 End Select
 
                 ' This runs for every hovered item, not only the two named ones.
@@ -88,6 +89,8 @@ Public Class DaldeDorMenuRenderer
     ''' The 4-pixel pen is centred on the outline of AffectedBounds.
     ''' </summary>
     Protected Overrides Sub OnRenderToolStripBorder(ByVal e As System.Windows.Forms.ToolStripRenderEventArgs)
-        e.Graphics.DrawRectangle(New Pen(RenegadeColors.cLineColor, 4), e.AffectedBounds)
+        Dim pBorder As New Pen(RenegadeColors.cLineColor, 4)
+        e.Graphics.DrawRectangle(pBorder, e.AffectedBounds)
+        pBorder.Dispose()
     End Sub
 End Class

@@ -24,8 +24,8 @@ Partial Class frmAbout
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmAbout))
         Me.PictureBox1 = New System.Windows.Forms.PictureBox
         Me.Label1 = New System.Windows.Forms.Label
-        Me.ilMin = New System.Windows.Forms.ImageList
-        Me.ilClose = New System.Windows.Forms.ImageList
+        Me.ilMin = New System.Windows.Forms.ImageList(Me.components)
+        Me.ilClose = New System.Windows.Forms.ImageList(Me.components)
         Me.pbClose = New System.Windows.Forms.PictureBox
         Me.pbMin = New System.Windows.Forms.PictureBox
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()

@@ -19,10 +19,12 @@ Public Class frmAbout
     Dim picClose_c As Image
 
     Private Sub frmAbout_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Every close request, including the one pbClose raises, is cancelled and turned into a
-        ' hide, so this instance and its state survive and can be shown again.
-        e.Cancel = True
-        Me.Hide()
+        ' A user's close, including the one pbClose raises, is cancelled and turned into a hide,
+        ' so this instance and its state survive and can be shown again. Exit and shutdown pass.
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
     End Sub
 
     Private Sub frmAbout_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -127,9 +129,13 @@ Public Class frmAbout
         g.FillRectangle(TitleBackColor, New Rectangle(3, 3, Me.Size.Width - 2, 20))
 
         'Print title text
-        g.DrawString(Me.Text, New Font("Franklin Gothic Medium", 8.25, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte)), TextBrush, 5, 5)
+        Dim TitleFont As New Font("Franklin Gothic Medium", 8.25, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
+        g.DrawString(Me.Text, TitleFont, TextBrush, 5, 5)
+        TitleFont.Dispose()
 
-        g.DrawLine(New Pen(Color.FromArgb(255, 174, 40), 2), 0, 23, Me.Size.Width - 2, 23)
+        Dim line_pen As New Pen(Color.FromArgb(255, 174, 40), 2)
+        g.DrawLine(line_pen, 0, 23, Me.Size.Width - 2, 23)
+        line_pen.Dispose()
 
         'Get rid of the three pens
         outer_pen.Dispose()

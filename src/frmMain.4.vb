@@ -37,6 +37,7 @@ Partial Public Class frmMain
 
         'Check that INIs are present
         Check_File_System()
+        If Exits = True Then Exit Sub
 
         'Setup the Graphics
         'Set Login Mouse Overs
@@ -61,11 +62,12 @@ Partial Public Class frmMain
         picClose_c = ilClose.Images.Item(2)
         pbClose.Image = picClose
 
-        'Load Settings
-        Load_Settings()
-
         'Prepare for Auto-Login
         Settings.ShowRawData = False
+        'Load Settings
+        Load_Settings()
+        If Exits = True Then Exit Sub
+
         'Check auto display of raw data form
         If Settings.ShowRawData = True Then RawForm.Show()
         'Set Restore from Tray Icon to disabled
@@ -179,10 +181,12 @@ Partial Public Class frmMain
         MyGraphics.DrawRectangle(myPen2, 1, 1, Size.Width - 3, Size.Height - 3)
         ' The header band runs from y = 3 to y = 23, where the divider line is drawn.
         MyGraphics.FillRectangle(myBrush, 3, 3, Size.Width - 2, 20)
-        MyGraphics.DrawString(Text, New Font("Franklin Gothic Medium", 8.25, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte)), myBrush2, 5, 5)
+        Dim myFont As New Font("Franklin Gothic Medium", 8.25, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
+        MyGraphics.DrawString(Text, myFont, myBrush2, 5, 5)
 
         'Draw the taskbar divider
-        MyGraphics.DrawLine(New Pen(Color.FromArgb(255, 174, 40), 2), 0, 23, Size.Width - 2, 23)
+        Dim dividerPen As New Pen(Color.FromArgb(255, 174, 40), 2)
+        MyGraphics.DrawLine(dividerPen, 0, 23, Size.Width - 2, 23)
 
         'logic for controls
         If gbLogin.Visible = True Then
@@ -201,6 +205,8 @@ Partial Public Class frmMain
         taskBarPen.Dispose()
         myBrush.Dispose()
         myBrush2.Dispose()
+        myFont.Dispose()
+        dividerPen.Dispose()
     End Sub
 
     Private Sub gbBuddyList_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gbBuddyList.MouseClick
@@ -231,10 +237,12 @@ Partial Public Class frmMain
         'Draw Buddy Window Form
         MyGraphics.DrawRectangle(myPen2, 1, 1, Size.Width - 3, Size.Height - 3)
         MyGraphics.FillRectangle(myBrush, 3, 3, Size.Width - 2, 20)
-        MyGraphics.DrawString(Text, New Font("Franklin Gothic Medium", 8.25, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte)), myBrush2, 5, 5)
+        Dim myFont As New Font("Franklin Gothic Medium", 8.25, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
+        MyGraphics.DrawString(Text, myFont, myBrush2, 5, 5)
 
         'Draw Task Bar Divider
-        MyGraphics.DrawLine(New Pen(Color.FromArgb(255, 174, 40), 2), 0, 23, Size.Width - 2, 23)
+        Dim dividerPen As New Pen(Color.FromArgb(255, 174, 40), 2)
+        MyGraphics.DrawLine(dividerPen, 0, 23, Size.Width - 2, 23)
 
         'clear gdi memory and elements
         myPen.Dispose()
@@ -242,6 +250,8 @@ Partial Public Class frmMain
         taskBarPen.Dispose()
         myBrush.Dispose()
         myBrush2.Dispose()
+        myFont.Dispose()
+        dividerPen.Dispose()
     End Sub
 
     Private Sub mnuSettings_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSettings.Click

@@ -235,7 +235,7 @@ Partial Public Class frmMain
         End If
         id = BSRead("general", "logmsg")
         If id <> "(none)" Then
-            Settings.EnableSounds = CBool(id)
+            Settings.LogMessages = CBool(id)
         Else
             MsgBox("ls_14 Error: Could not read ""logmsg"" from BuddySettings.ini", MsgBoxStyle.Critical, "Settings Load Error")
             Exits = True
@@ -275,6 +275,7 @@ Partial Public Class frmMain
                 regKey.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
                 ' Add the value
                 regKey.SetValue("DaldeDor", Application.ExecutablePath)
+                regKey.Close()
             Else
                 Dim regKey As RegistryKey
                 ' Create the key
@@ -290,6 +291,7 @@ Partial Public Class frmMain
                     ' Delete the value
                     regKey.DeleteValue("DaldeDor")
                 End If
+                regKey.Close()
             End If
         Else
             MsgBox("ls_16 Error: Could not read ""startup"" from BuddySettings.ini", MsgBoxStyle.Critical, "Settings Load Error")

@@ -114,7 +114,7 @@ Partial Public Class frmMain
                         blFound = True
                     End If
                 Else
-                    MsgBox("Error: Could not read ""nick"" from """ & intExtended & """ - " & "Buddies.ini", MsgBoxStyle.Critical, "Login Error")
+                    MsgBox("Error: Could not read ""nick"" from """ & i & """ - " & "Buddies.ini", MsgBoxStyle.Critical, "Login Error")
                     Me.Exits = True
                     Me.Close()
                     Exit Sub
@@ -143,13 +143,13 @@ Partial Public Class frmMain
                                 NewBuddyList.Add(LCase(strBuddy))
                             End If
                         Else
-                            MsgBox("Error: Could not read ""nick"" from """ & intOldBuddies & """ - " & "Buddies.ini", MsgBoxStyle.Critical, "Login Error")
+                            MsgBox("Error: Could not read ""nick"" from """ & i & """ - " & "Buddies.ini", MsgBoxStyle.Critical, "Login Error")
                             Me.Exits = True
                             Me.Close()
                             Exit Sub
                         End If
                     Next
-                    If NewBuddyList.Count > 0 Then
+                    If NewBuddyList.Count < intOldBuddies Then
                         Me.INIWrite("general", "buddies", System.IO.Directory.GetCurrentDirectory + "\Buddies.ini", NewBuddyList.Count.ToString)
                         ' Old sections are deleted up to the previous count, not the new one, so
                         ' the last numbered section does not survive as a stale duplicate.
@@ -341,7 +341,7 @@ Partial Public Class frmMain
                 Exit Sub
         End Select
 
-        Dim strChattingTo As String = e.Node.Name.Replace("chn", "")
+        Dim strChattingTo As String = e.Node.Name.Remove(0, 3)
         ' This runs before the scan so the search and the slot reuse below see the current Pages
         ' array.
         Remove_Null_Pages()
@@ -441,7 +441,7 @@ Partial Public Class frmMain
                 Exit Sub
         End Select
 
-        Dim strBuddy As String = LCase(tvBuddy.SelectedNode.Name.Replace("chn", ""))
+        Dim strBuddy As String = LCase(tvBuddy.SelectedNode.Name.Remove(0, 3))
         Remove_Null_Pages()
         Dim ChatExists As Boolean = False
         For x = 0 To UBound(Pages)
@@ -501,7 +501,7 @@ Partial Public Class frmMain
             Case "nBlocked"
                 Exit Sub
         End Select
-        Dim strBuddy As String = tvBuddy.SelectedNode.Name.Replace("chn", "")
+        Dim strBuddy As String = tvBuddy.SelectedNode.Name.Remove(0, 3)
 
         If MessageBox.Show("Are you sure you want to BLOCK " & strBuddy & "?", "Block Confirmation", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
             ' The node is taken out of its current group before Add_Block runs.
@@ -518,7 +518,7 @@ Partial Public Class frmMain
             Case "nBlocked"
                 Exit Sub
         End Select
-        Dim strBuddy As String = tvBuddy.SelectedNode.Name.Replace("chn", "")
+        Dim strBuddy As String = tvBuddy.SelectedNode.Name.Remove(0, 3)
 
         ' The nick is passed in lowercase, matching the form stored in Blocks and the node names.
         Dim Success As Boolean = Remove_Block(LCase(strBuddy))

@@ -176,7 +176,7 @@ Partial Public Class frmMain
                 If strBuddy <> "(none)" Then
                     strBuddyList = strBuddyList & LCase(strBuddy) & "`"
                 Else
-                    MsgBox("Error: Could not read ""nick"" from """ & CStr(x) & """ - Buddies.ini", MsgBoxStyle.Critical, "Settings Load Error")
+                    MsgBox("Error: Could not read ""nick"" from """ & CStr(i) & """ - Buddies.ini", MsgBoxStyle.Critical, "Settings Load Error")
                     Exits = True
                     Me.Close()
                     Return Nothing
@@ -490,12 +490,12 @@ Start_Code:
                             Return False
                         End If
                     End If
+                Else
+                    MsgBox("Remove_Block Error: Could not read ""blocks"" from Blocks.ini", MsgBoxStyle.Critical, "Block Load Error")
+                    Exits = True
+                    Me.Close()
+                    Exit Function
                 End If
-            Else
-                MsgBox("Remove_Block Error: Could not read ""blocks"" from Blocks.ini", MsgBoxStyle.Critical, "Block Load Error")
-                Exits = True
-                Me.Close()
-                Exit Function
             End If
         Catch ex As Exception
             Return False

@@ -89,12 +89,13 @@ Public Class frmPage
         Dim mainBorderPen As New Pen(Color.FromArgb(255, 174, 40), 2)
         Dim titleBrush As New SolidBrush(Color.FromArgb(50, 255, 174, 40))
         Dim titleTextBrush As New SolidBrush(Color.FromArgb(255, 174, 40))
+        Dim titleFont As New Font("Franklin Gothic Medium", 8.25!, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
 
         ' Inset by 1 and shrunk by 3 so the 3-pixel pen stays inside the 400x400 form.
         g.DrawRectangle(formBorderPen, New Rectangle(1, 1, Me.Size.Width - 3, Me.Size.Height - 3))
         ' The 20-pixel band matches the Y <= 20 title area checked in MouseUp.
         g.FillRectangle(titleBrush, New Rectangle(3, 3, Me.Size.Width - 2, 20))
-        g.DrawString(Me.Text, New Font("Franklin Gothic Medium", 8.25!, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte)), titleTextBrush, 5, 5)
+        g.DrawString(Me.Text, titleFont, titleTextBrush, 5, 5)
         ' DrawRectangle covers Width + 1 pixels, so 1 is taken off to sit on the control's edge.
         g.DrawRectangle(formBorderPen, New Rectangle(txtChat.Location, New Size(txtChat.Size.Width - 1, txtChat.Size.Height - 1)))
         g.DrawRectangle(formBorderPen, New Rectangle(txtSend.Location, New Size(txtSend.Size.Width - 1, txtSend.Size.Height - 1)))
@@ -103,6 +104,9 @@ Public Class frmPage
 
         formBorderPen.Dispose()
         mainBorderPen.Dispose()
+        titleBrush.Dispose()
+        titleTextBrush.Dispose()
+        titleFont.Dispose()
     End Sub
 
     Private Sub btnSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSend.Click

@@ -10,9 +10,16 @@ Public Module LoginPanelTests
         SetIni("BuddySettings.ini", "general", "serial", Serial)
         SetIni("BuddySettings.ini", "general", "saveserial", "1")
         SetIni("BuddySettings.ini", "general", "masksrl", "1")
+        SetIni("BuddySettings.ini", "general", "enablesounds", "1")
         Dim f As frmMain = StartMain()
         Check(f.Visible AndAlso f.gbLogin.Visible, "the login panel is shown")
         Check(TypeOf f.MainMenuStrip.Renderer Is DaldeDorMenuRenderer AndAlso TypeOf f.TrayContextMenuStrip.Renderer Is DaldeDorContextMenuRenderer, "the menus use the two renderers")
+        ' The tray menu draws any item's text in yellow, whatever colour the item asks for.
+        Using bmp As New Bitmap(60, 20), g As Graphics = Graphics.FromImage(bmp)
+            f.TrayContextMenuStrip.Renderer.DrawItemText(New ToolStripItemTextRenderEventArgs(g, f.tmnuExit, "Exit", New Rectangle(0, 0, 60, 20), Color.Black, f.Font, TextFormatFlags.Default))
+            Check(Enumerable.Range(0, 1200).Any(Function(i) bmp.GetPixel(i Mod 60, i \ 60).ToArgb() = Color.FromArgb(254, 213, 40).ToArgb()), "yellow tray menu text")
+        End Using
+        Check(f.Settings.EnableSounds AndAlso Not f.Settings.LogMessages, "enablesounds and logmsg each load into their own setting")
         Equal("alice|alice123|" & Serial, f.txtNick.Text & "|" & f.txtPass.Text & "|" & f.txtSerial.Text, "restored fields")
         Check(f.cbRN.Checked AndAlso f.cbRP.Checked AndAlso f.cbRS.Checked, "the remember boxes are ticked")
         Check(Not f.txtNick.Enabled AndAlso Not f.txtPass.Enabled AndAlso Not f.txtSerial.Enabled, "restored fields are locked")
@@ -131,6 +138,9 @@ Public Module LoginPanelTests
         Check(Not a.Visible AndAlso Not a.IsDisposed, "closing hides it")
         f.mnuAbout.PerformClick()
         Check(a.Visible, "About shows it again")
+        Dim closing As New FormClosingEventArgs(CloseReason.WindowsShutDown, False)
+        Raise(a, "OnFormClosing", closing)
+        Check(Not closing.Cancel, "About lets a shutdown close it")
     End Sub
 
     <Test> Public Sub Exit_AsksAndEndsOnYes()
