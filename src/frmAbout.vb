@@ -98,9 +98,7 @@ Public Class frmAbout
             Dim pt As Point = Me.PointToScreen(New Point(e.X, e.Y))
             ' The new position is the cursor's screen point minus start_point, e.g. a cursor at
             ' (500, 300) with start_point (40, 10) puts the form at (460, 290).
-            Dim new_location As Point = New Point( _
-                pt.X - start_point.X, pt.Y - start_point.Y)
-            Me.Location = new_location
+            Me.Location = New Point(pt.X - start_point.X, pt.Y - start_point.Y)
         End If
     End Sub
 
@@ -129,7 +127,7 @@ Public Class frmAbout
         g.FillRectangle(TitleBackColor, New Rectangle(3, 3, Me.Size.Width - 2, 20))
 
         'Print title text
-        Dim TitleFont As New Font("Franklin Gothic Medium", 8.25, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
+        Dim TitleFont As New Font("Franklin Gothic Medium", 8.25, FontStyle.Bold, GraphicsUnit.Point, 0)
         g.DrawString(Me.Text, TitleFont, TextBrush, 5, 5)
         TitleFont.Dispose()
 

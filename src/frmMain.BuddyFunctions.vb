@@ -153,7 +153,7 @@ Partial Public Class frmMain
 #Region "Buddy Functions"
 
     Public Function Get_Extended_Buddies() As String
-        Dim strBuddyCount As String, strX As String, strBuddyList As String, strBuddy As String, x As Integer
+        Dim strBuddyCount As String, strBuddyList As String, strBuddy As String, x As Integer
         ' The count lives under [general] buddies. A "(none)" result is treated as a missing
         ' key and closes the form. Integer.Parse throws if the stored value is not a whole
         ' number.
@@ -183,8 +183,7 @@ Partial Public Class frmMain
                 End If
             Next
             ' The separator added after the last nick is cut off here.
-            strX = strBuddyList.Substring(Len(strBuddyList) - 1, 1)
-            If strX = "`" Then
+            If strBuddyList.Substring(Len(strBuddyList) - 1, 1) = "`" Then
                 Return strBuddyList.Remove(Len(strBuddyList) - 1, 1)
             Else
                 Return strBuddyList
@@ -261,8 +260,7 @@ Partial Public Class frmMain
                     x = Integer.Parse(strBuddyCount)
                     If x > 0 Then
                         If strExtendedBuddies.Length > 0 Then
-                            Dim BuddyList() As String = strExtendedBuddies.Split(Char.Parse("`"))
-                            Dim buddyList2 As New ArrayList(BuddyList)
+                            Dim buddyList2 As New ArrayList(strExtendedBuddies.Split("`"c))
                             Dim found As Boolean = False
                             If buddyList2.Contains(strBuddy) Then
                                 found = True
@@ -279,9 +277,7 @@ Partial Public Class frmMain
                                 Next
 
                                 If strExtendedBuddies.Length > 0 Then
-                                    Dim strX As String = strExtendedBuddies.Substring(Len(strExtendedBuddies) - 1, 1)
-
-                                    If strX = "`" Then
+                                    If strExtendedBuddies.Substring(Len(strExtendedBuddies) - 1, 1) = "`" Then
                                         strExtendedBuddies = strExtendedBuddies.Remove(Len(strExtendedBuddies) - 1, 1)
                                     End If
                                 Else
@@ -333,7 +329,7 @@ Partial Public Class frmMain
         Catch ex As Exception
             ' Any exception shows a message and closes the form, like a failed read of the
             ' count.
-            MsgBox("Remove_Buddy Error: " & ex.Message.ToString, MsgBoxStyle.Critical, "Add Buddy Error")
+            MsgBox("Remove_Buddy Error: " & ex.Message, MsgBoxStyle.Critical, "Add Buddy Error")
             Exits = True
             Me.Close()
             Exit Function
@@ -341,7 +337,7 @@ Partial Public Class frmMain
     End Function
 
     Private Sub btnAddBuddy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddBuddy.Click
-        Dim x As String, valid As Boolean
+        Dim x As String
 
 ' Invalid input loops back to the prompt. An empty result, which InputBox also returns on Cancel,
 ' leaves the handler. Accepted nicks are 2 to 9 characters long and are stored in lower case.
@@ -350,8 +346,7 @@ Start_Code:
         If x = "" Then Exit Sub
         If x.Length > 1 Then
             If x.Length < 10 Then
-                valid = Valid_Nick(x)
-                If valid Then
+                If Valid_Nick(x) Then
                     ' Adding is refused until CanAddBuddies is set. This case shows a message
                     ' without prompting again.
                     If CanAddBuddies Then
@@ -412,7 +407,7 @@ Start_Code:
                 End If
             End If
         Catch ex As Exception
-            MsgBox("Add_Block Error: " & ex.Message.ToString, MsgBoxStyle.Critical, "Block Error")
+            MsgBox("Add_Block Error: " & ex.Message, MsgBoxStyle.Critical, "Block Error")
             Exits = True
             Me.Close()
             Exit Sub
@@ -432,8 +427,7 @@ Start_Code:
                     x = Integer.Parse(strBlockCount)
                     If x > 0 Then
                         If strBlocks.Length > 0 Then
-                            Dim BlocksList() As String = strBlocks.Split(Char.Parse("`"))
-                            Dim blocklist2 As New ArrayList(BlocksList)
+                            Dim blocklist2 As New ArrayList(strBlocks.Split("`"c))
                             Dim found As Boolean
                             If blocklist2.Contains(strNick) Then
                                 found = True
@@ -447,9 +441,7 @@ Start_Code:
                                 Next
 
                                 If strBlocks.Length > 0 Then
-                                    Dim strX As String = strBlocks.Substring(Len(strBlocks) - 1, 1)
-
-                                    If strX = "`" Then
+                                    If strBlocks.Substring(Len(strBlocks) - 1, 1) = "`" Then
                                         strBlocks = strBlocks.Remove(Len(strBlocks) - 1, 1)
                                     End If
                                 End If
@@ -515,8 +507,7 @@ Start_Code:
     ''' sent.
     ''' </summary>
     Private Sub Sock_onConnect() Handles Sock.onConnect
-        Dim del As onConnect_Delegate = New onConnect_Delegate(AddressOf onConnect)
-        Me.Invoke(del)
+        Me.Invoke(New onConnect_Delegate(AddressOf onConnect))
 
         Me.Send("CVERS 11020 3072")
         Me.Send("PASS supersecret")
@@ -529,23 +520,19 @@ Start_Code:
     End Sub
 
     Private Sub Sock_onDisconnect() Handles Sock.onDisconnect
-        Dim del As onDisconnect_Delegate = New onDisconnect_Delegate(AddressOf onDisconnect)
-        Me.Invoke(del)
+        Me.Invoke(New onDisconnect_Delegate(AddressOf onDisconnect))
     End Sub
 
     Private Sub Sock_onDataArrival(ByVal Data() As Byte, ByVal TotalBytes As Integer) Handles Sock.onDataArrival
-        Dim del As onData_Arrival_Delegate = New onData_Arrival_Delegate(AddressOf onData_Arrival)
         ' Trailing NUL characters are trimmed before the text reaches onData_Arrival on the
         ' form's thread.
-        Me.Invoke(del, Sock.BytestoString(Data).TrimEnd(Chr(0)))
+        Me.Invoke(New onData_Arrival_Delegate(AddressOf onData_Arrival), Sock.BytestoString(Data).TrimEnd(Chr(0)))
     End Sub
 
     Private Sub Sock_onError(ByVal Description As String) Handles Sock.onError
         ' The socket is closed first, then the error is reported on the form's thread.
         Sock.Disconnect()
-        Dim del As onError_Delegate = New onError_Delegate(AddressOf onError)
-        Me.Invoke(del, Description)
-        Exit Sub
+        Me.Invoke(New onError_Delegate(AddressOf onError), Description)
     End Sub
 
     ''' <summary>

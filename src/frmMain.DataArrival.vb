@@ -69,7 +69,7 @@ Partial Public Class frmMain
 
         For x = 0 To UBound(strLines)
             If strLines(x) <> "" Then
-                strMess = strLines(x).Split(CChar(" "))
+                strMess = strLines(x).Split(" "c)
 
                 ' Server lines start with ':' and carry a numeric code or PAGE in the second
                 ' field. Any other line is only checked for PING.
@@ -204,10 +204,10 @@ Partial Public Class frmMain
                                         ' are appended, so that name is not added twice.
                                         If strExtendedBuddies <> "(none)" Then
                                             Buddies.Clear()
-                                            Buddies = New ArrayList(strExtendedBuddies.Split(CChar("`")))
+                                            Buddies = New ArrayList(strExtendedBuddies.Split("`"c))
                                             Buddies.Sort()
                                             WOLBuddies.Clear()
-                                            WOLBuddies = New ArrayList(strMess(3).Split(CChar("`")))
+                                            WOLBuddies = New ArrayList(strMess(3).Split("`"c))
                                             WOLBuddies.Sort()
                                             Dim Remove1 As ArrayList = New ArrayList
                                             Dim x1 As Integer
@@ -224,7 +224,7 @@ Partial Public Class frmMain
                                             Buddies.Sort()
                                         Else
                                             Buddies.Clear()
-                                            Buddies = New ArrayList(strMess(3).Split(CChar("`")))
+                                            Buddies = New ArrayList(strMess(3).Split("`"c))
                                             Buddies.Sort()
                                             WOLBuddies.Clear()
                                             ' WOLBuddies now refers to the same list object as
@@ -260,7 +260,7 @@ Partial Public Class frmMain
                                         'buddy list (empty) [ADD BUDDIES TO THERE LIST]
                                         If strExtendedBuddies <> "(none)" Then
                                             Buddies.Clear()
-                                            Buddies = New ArrayList(strExtendedBuddies.Split(CChar("`")))
+                                            Buddies = New ArrayList(strExtendedBuddies.Split("`"c))
                                             intBuddies = Buddies.Count
                                             intCurBuddy = 0
                                             WOLBuddies.Clear()
@@ -387,7 +387,7 @@ Partial Public Class frmMain
                                     ' The sender is the part of the first field before "!". Blocks
                                     ' is checked against the name as sent, and the chat window
                                     ' gets it lowercased.
-                                    Dim frm() As String = strFrom.Split(CChar("!"))
+                                    Dim frm() As String = strFrom.Split("!"c)
                                     If Blocks.Contains(frm(0)) = False Then
                                         ' The start index is the three separating spaces, plus the
                                         ' lengths of the first three fields, plus one more
@@ -395,10 +395,9 @@ Partial Public Class frmMain
                                         ' dropped. Example: ":bob!x PAGE me :hi" gives 4+6+4+2 =
                                         ' 16, which yields "hi".
                                         Dim strPage As String = strLines(x).Substring(4 + strMess(0).Length + strMess(1).Length + strMess(2).Length, strLines(x).Length - (4 + strMess(0).Length + strMess(1).Length + strMess(2).Length))
-                                        Dim myDelegate As New Send_Page_To_Window_Delegate(AddressOf Send_Page_To_Window)
                                         ' Invoke runs Send_Page_To_Window on the thread that owns
                                         ' the form and waits until it returns.
-                                        Me.Invoke(myDelegate, New Object() {LCase(frm(0)), strPage})
+                                        Me.Invoke(New Send_Page_To_Window_Delegate(AddressOf Send_Page_To_Window), New Object() {LCase(frm(0)), strPage})
                                     End If
                                 End If
                         End Select

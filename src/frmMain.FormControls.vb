@@ -281,12 +281,10 @@ Partial Public Class frmMain
     End Sub
     Private Sub frmMain_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
         If dragging = True Then
-            Dim pnt As New Point(e.X, e.Y)
-            Dim target_point As Point = Me.PointToScreen(pnt)
+            Dim target_point As Point = Me.PointToScreen(New Point(e.X, e.Y))
             ' Subtracting start_point keeps the grab offset. Example: with the cursor at screen
             ' (500,300) and start_point (40,10), the form moves to (460,290).
-            Dim NewPoint As New Point(target_point.X - start_point.X, target_point.Y - start_point.Y)
-            Me.Location = NewPoint
+            Me.Location = New Point(target_point.X - start_point.X, target_point.Y - start_point.Y)
         End If
     End Sub
     Private Sub gbLogin_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gbLogin.MouseDown, gbBuddyList.MouseDown
@@ -307,10 +305,8 @@ Partial Public Class frmMain
     End Sub
     Private Sub gbLogin_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gbLogin.MouseMove
         If dragging = True Then
-            Dim pnt As New Point(e.X, e.Y)
-            Dim target_point As Point = Me.PointToScreen(pnt)
-            Dim NewPoint As New Point(target_point.X - start_point.X, target_point.Y - start_point.Y)
-            Me.Location = NewPoint
+            Dim target_point As Point = Me.PointToScreen(New Point(e.X, e.Y))
+            Me.Location = New Point(target_point.X - start_point.X, target_point.Y - start_point.Y)
         End If
     End Sub
     Private Sub gbBuddyList_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gbBuddyList.MouseUp
@@ -322,10 +318,8 @@ Partial Public Class frmMain
     End Sub
     Private Sub gbBuddyList_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gbBuddyList.MouseMove
         If dragging = True Then
-            Dim pnt As New Point(e.X, e.Y)
-            Dim target_point As Point = Me.PointToScreen(pnt)
-            Dim NewPoint As New Point(target_point.X - start_point.X, target_point.Y - start_point.Y)
-            Me.Location = NewPoint
+            Dim target_point As Point = Me.PointToScreen(New Point(e.X, e.Y))
+            Me.Location = New Point(target_point.X - start_point.X, target_point.Y - start_point.Y)
         End If
     End Sub
 
@@ -521,8 +515,7 @@ Partial Public Class frmMain
         Dim strBuddy As String = tvBuddy.SelectedNode.Name.Remove(0, 3)
 
         ' The nick is passed in lowercase, matching the form stored in Blocks and the node names.
-        Dim Success As Boolean = Remove_Block(LCase(strBuddy))
-        If Success = True Then
+        If Remove_Block(LCase(strBuddy)) Then
             MessageBox.Show(strBuddy & " has been unblocked.", "Unblock user", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             MessageBox.Show("Error unblocking: " & strBuddy, "Unblock user", MessageBoxButtons.OK, MessageBoxIcon.Warning)

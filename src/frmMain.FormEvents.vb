@@ -181,7 +181,7 @@ Partial Public Class frmMain
         MyGraphics.DrawRectangle(myPen2, 1, 1, Size.Width - 3, Size.Height - 3)
         ' The header band runs from y = 3 to y = 23, where the divider line is drawn.
         MyGraphics.FillRectangle(myBrush, 3, 3, Size.Width - 2, 20)
-        Dim myFont As New Font("Franklin Gothic Medium", 8.25, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
+        Dim myFont As New Font("Franklin Gothic Medium", 8.25, FontStyle.Bold, GraphicsUnit.Point, 0)
         MyGraphics.DrawString(Text, myFont, myBrush2, 5, 5)
 
         'Draw the taskbar divider
@@ -237,7 +237,7 @@ Partial Public Class frmMain
         'Draw Buddy Window Form
         MyGraphics.DrawRectangle(myPen2, 1, 1, Size.Width - 3, Size.Height - 3)
         MyGraphics.FillRectangle(myBrush, 3, 3, Size.Width - 2, 20)
-        Dim myFont As New Font("Franklin Gothic Medium", 8.25, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
+        Dim myFont As New Font("Franklin Gothic Medium", 8.25, FontStyle.Bold, GraphicsUnit.Point, 0)
         MyGraphics.DrawString(Text, myFont, myBrush2, 5, 5)
 
         'Draw Task Bar Divider
@@ -556,7 +556,7 @@ Partial Public Class frmMain
         If Me.cbMaskSerial.Checked = True Then
             Settings.MaskSerial = True
             ' Each character of the serial is shown as an x while masking is on.
-            Me.txtSerial.PasswordChar = Char.Parse("x")
+            Me.txtSerial.PasswordChar = "x"c
 
         Else
             Settings.MaskSerial = False

@@ -282,12 +282,10 @@ Partial Public Class frmMain
                 regKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
                 ' Open the Key for writting
                 regKey.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
-                Dim runValue As String
                 ' The "(NONE)" default lets a missing value be detected without an exception;
                 ' RegistryKey.DeleteValue throws when the named value does not exist, so the
                 ' delete runs only after this check.
-                runValue = regKey.GetValue("DaldeDor", "(NONE)").ToString()
-                If runValue <> "(NONE)" Then
+                If regKey.GetValue("DaldeDor", "(NONE)").ToString() <> "(NONE)" Then
                     ' Delete the value
                     regKey.DeleteValue("DaldeDor")
                 End If

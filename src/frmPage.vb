@@ -89,7 +89,7 @@ Public Class frmPage
         Dim mainBorderPen As New Pen(Color.FromArgb(255, 174, 40), 2)
         Dim titleBrush As New SolidBrush(Color.FromArgb(50, 255, 174, 40))
         Dim titleTextBrush As New SolidBrush(Color.FromArgb(255, 174, 40))
-        Dim titleFont As New Font("Franklin Gothic Medium", 8.25!, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
+        Dim titleFont As New Font("Franklin Gothic Medium", 8.25!, FontStyle.Bold, GraphicsUnit.Point, 0)
 
         ' Inset by 1 and shrunk by 3 so the 3-pixel pen stays inside the 400x400 form.
         g.DrawRectangle(formBorderPen, New Rectangle(1, 1, Me.Size.Width - 3, Me.Size.Height - 3))
