@@ -106,22 +106,22 @@ Public Class frmAbout
         Dim g As Graphics = e.Graphics
 
         'Create three pens
-        Dim outer_pen As Pen = New Pen(RenegadeColors.cLineColor, 2)
-        Dim pink_pen As Pen = New Pen(Color.Transparent, 2)
-        Dim white_pen As Pen = New Pen(Color.FromArgb(255, 174, 40), 3)
+        Dim label_pen As Pen = New Pen(RenegadeColors.cLineColor, 2)
+        Dim clear_pen As Pen = New Pen(Color.Transparent, 2)
+        Dim form_border_pen As Pen = New Pen(RenegadeColors.cLineColor, 3)
 
         'declare backcolors
         Dim TitleBackColor As SolidBrush = New SolidBrush(Color.FromArgb(50, 255, 174, 40))
 
         'declare textbrushes
-        Dim TextBrush As SolidBrush = New SolidBrush(Color.FromArgb(255, 174, 40))
+        Dim TextBrush As SolidBrush = New SolidBrush(RenegadeColors.cLineColor)
 
         'draw outer rectangle
-        g.DrawRectangle(outer_pen, New Rectangle(Label1.Location, Me.Label1.size))
+        g.DrawRectangle(label_pen, New Rectangle(Label1.Location, Me.Label1.size))
 
         ' With no native border, Size equals the client size, so at 242x430 this frames (1, 1) to
         ' (240, 428) inside the 3-pixel pen.
-        g.DrawRectangle(white_pen, New Rectangle(1, 1, Me.Size.Width - 3, Me.Size.Height - 3))
+        g.DrawRectangle(form_border_pen, New Rectangle(1, 1, Me.Size.Width - 3, Me.Size.Height - 3))
 
         ' The 20-pixel title band covers y 3 to 22, and the line drawn at y 23 closes it off.
         g.FillRectangle(TitleBackColor, New Rectangle(3, 3, Me.Size.Width - 2, 20))
@@ -131,14 +131,14 @@ Public Class frmAbout
         g.DrawString(Me.Text, TitleFont, TextBrush, 5, 5)
         TitleFont.Dispose()
 
-        Dim line_pen As New Pen(Color.FromArgb(255, 174, 40), 2)
+        Dim line_pen As New Pen(RenegadeColors.cLineColor, 2)
         g.DrawLine(line_pen, 0, 23, Me.Size.Width - 2, 23)
         line_pen.Dispose()
 
         'Get rid of the three pens
-        outer_pen.Dispose()
-        white_pen.Dispose()
-        pink_pen.Dispose()
+        label_pen.Dispose()
+        form_border_pen.Dispose()
+        clear_pen.Dispose()
 
         'Get rid of the two solid brushes.
         TitleBackColor.Dispose()

@@ -65,29 +65,29 @@ Partial Public Class frmMain
 
     Public Sub Remove_Null_Pages()
         Dim i As Int32
-        Dim int As Int32
+        Dim intKept As Int32
 
         ' Pages is compacted into a copy that keeps only windows that are not Nothing, not
         ' disposed and still created. For example, three slots with slot 1 disposed leave two
         ' windows in slots 0 and 1.
         Dim tmppages(UBound(Pages)) As frmPage
 
-        int = 0
+        intKept = 0
 
         For i = 0 To UBound(Pages)
             If Not Pages(i) Is Nothing Then
                 If Not Pages(i).IsDisposed Then
                     If Pages(i).Created Then
-                        tmppages(int) = Pages(i)
-                        int = int + 1
+                        tmppages(intKept) = Pages(i)
+                        intKept = intKept + 1
                     End If
                 End If
             End If
         Next
 
-        If int > 0 Then
-            ReDim Pages(int - 1)
-            ReDim Preserve tmppages(int - 1)
+        If intKept > 0 Then
+            ReDim Pages(intKept - 1)
+            ReDim Preserve tmppages(intKept - 1)
             Pages = tmppages
         Else
             ' With no live windows left, Pages becomes one slot holding Nothing, so

@@ -622,10 +622,10 @@ Partial Public Class frmMain
     End Function
 
     Private Sub Alert_DesktopAlertLinkClicked(ByVal sender As Object, ByVal e As DesktopAlertLinkClickedEventArgs) Handles Alert.DesktopAlertLinkClicked
-        Dim tmp As String = e.WindowInfo.Data.ToString
+        Dim strNick As String = e.WindowInfo.Data.ToString
 
-        If Not tmp Is Nothing Then
-            If tmp.Length > 0 Then
+        If Not strNick Is Nothing Then
+            If strNick.Length > 0 Then
                 Remove_Null_Pages()
 
                 Dim pageFound As Boolean = False
@@ -635,7 +635,7 @@ Partial Public Class frmMain
                     If Not Pages(i) Is Nothing Then
                         ' Nicks are matched case-insensitively, and an existing window is focused
                         ' rather than a second one being opened.
-                        If LCase(Pages(i).ChattingTo) = LCase(tmp) Then
+                        If LCase(Pages(i).ChattingTo) = LCase(strNick) Then
                             pageFound = True
                             Pages(i).Focus()
                             Pages(i).txtSend.Focus()
@@ -649,15 +649,15 @@ Partial Public Class frmMain
                     ' window goes in the last slot.
                     If Pages(0) Is Nothing Then
                         Pages(0) = New frmPage
-                        Pages(0).ChattingTo = tmp
-                        Pages(0).Text = String.Format("Chatting with {0} | DaldeDor v{1}", tmp, Version)
+                        Pages(0).ChattingTo = strNick
+                        Pages(0).Text = String.Format("Chatting with {0} | DaldeDor v{1}", strNick, Version)
                         Pages(0).Show()
                         Pages(0).txtSend.Focus()
                     Else
                         ReDim Preserve Pages(UBound(Pages) + 1)
                         Pages(UBound(Pages)) = New frmPage
-                        Pages(UBound(Pages)).ChattingTo = tmp
-                        Pages(UBound(Pages)).Text = String.Format("Chatting with {0} | DaldeDor v{1}", tmp, Version)
+                        Pages(UBound(Pages)).ChattingTo = strNick
+                        Pages(UBound(Pages)).Text = String.Format("Chatting with {0} | DaldeDor v{1}", strNick, Version)
                         Pages(UBound(Pages)).Show()
                         Pages(UBound(Pages)).txtSend.Focus()
                     End If

@@ -171,41 +171,41 @@ Partial Public Class frmMain
 
     Private Sub frmMain_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Dim MyGraphics As Graphics = e.Graphics
-        Dim myPen As New Pen(cLineColor, 3)
-        Dim myPen2 As New Pen(Color.FromArgb(255, 174, 40), 3)
-        Dim taskBarPen As New Pen(Color.Transparent, 2)
-        Dim myBrush As New SolidBrush(Color.FromArgb(50, 255, 174, 40))
-        Dim myBrush2 As New SolidBrush(Color.FromArgb(255, 174, 40))
+        Dim fieldPen As New Pen(cLineColor, 3)
+        Dim formBorderPen As New Pen(cLineColor, 3)
+        Dim clearPen As New Pen(Color.Transparent, 2)
+        Dim titleBrush As New SolidBrush(Color.FromArgb(50, 255, 174, 40))
+        Dim titleTextBrush As New SolidBrush(cLineColor)
 
         'Draw Window Form
-        MyGraphics.DrawRectangle(myPen2, 1, 1, Size.Width - 3, Size.Height - 3)
+        MyGraphics.DrawRectangle(formBorderPen, 1, 1, Size.Width - 3, Size.Height - 3)
         ' The header band runs from y = 3 to y = 23, where the divider line is drawn.
-        MyGraphics.FillRectangle(myBrush, 3, 3, Size.Width - 2, 20)
-        Dim myFont As New Font("Franklin Gothic Medium", 8.25, FontStyle.Bold, GraphicsUnit.Point, 0)
-        MyGraphics.DrawString(Text, myFont, myBrush2, 5, 5)
+        MyGraphics.FillRectangle(titleBrush, 3, 3, Size.Width - 2, 20)
+        Dim titleFont As New Font("Franklin Gothic Medium", 8.25, FontStyle.Bold, GraphicsUnit.Point, 0)
+        MyGraphics.DrawString(Text, titleFont, titleTextBrush, 5, 5)
 
         'Draw the taskbar divider
-        Dim dividerPen As New Pen(Color.FromArgb(255, 174, 40), 2)
+        Dim dividerPen As New Pen(cLineColor, 2)
         MyGraphics.DrawLine(dividerPen, 0, 23, Size.Width - 2, 23)
 
         'logic for controls
         If gbLogin.Visible = True Then
             'Draw Login Items
-            MyGraphics.DrawRectangle(myPen, Me.txtNick.Location.X, Me.txtNick.Location.Y, Me.txtNick.Size.Width, Me.txtNick.Size.Height)
-            MyGraphics.DrawRectangle(myPen, Me.txtPass.Location.X, Me.txtPass.Location.Y, Me.txtPass.Size.Width, Me.txtPass.Size.Height)
-            MyGraphics.DrawRectangle(myPen, Me.txtSerial.Location.X, Me.txtSerial.Location.Y, Me.txtSerial.Size.Width, Me.txtSerial.Size.Height)
-            ' taskBarPen is fully transparent, so this rectangle leaves the pixels around pbLogin
+            MyGraphics.DrawRectangle(fieldPen, Me.txtNick.Location.X, Me.txtNick.Location.Y, Me.txtNick.Size.Width, Me.txtNick.Size.Height)
+            MyGraphics.DrawRectangle(fieldPen, Me.txtPass.Location.X, Me.txtPass.Location.Y, Me.txtPass.Size.Width, Me.txtPass.Size.Height)
+            MyGraphics.DrawRectangle(fieldPen, Me.txtSerial.Location.X, Me.txtSerial.Location.Y, Me.txtSerial.Size.Width, Me.txtSerial.Size.Height)
+            ' clearPen is fully transparent, so this rectangle leaves the pixels around pbLogin
             ' unchanged.
-            MyGraphics.DrawRectangle(taskBarPen, Me.pbLogin.Location.X, Me.pbLogin.Location.Y, Me.pbLogin.Size.Width, Me.pbLogin.Size.Height)
+            MyGraphics.DrawRectangle(clearPen, Me.pbLogin.Location.X, Me.pbLogin.Location.Y, Me.pbLogin.Size.Width, Me.pbLogin.Size.Height)
         End If
 
         'clear gdi memory and elements
-        myPen.Dispose()
-        myPen2.Dispose()
-        taskBarPen.Dispose()
-        myBrush.Dispose()
-        myBrush2.Dispose()
-        myFont.Dispose()
+        fieldPen.Dispose()
+        formBorderPen.Dispose()
+        clearPen.Dispose()
+        titleBrush.Dispose()
+        titleTextBrush.Dispose()
+        titleFont.Dispose()
         dividerPen.Dispose()
     End Sub
 
@@ -228,29 +228,29 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub gbBuddyList_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles gbBuddyList.Paint
         Dim MyGraphics As Graphics = e.Graphics
-        Dim myPen As New Pen(cLineColor, 3)
-        Dim myPen2 As New Pen(Color.FromArgb(255, 174, 40), 3)
-        Dim taskBarPen As New Pen(Color.Transparent, 2)
-        Dim myBrush As New SolidBrush(Color.FromArgb(50, 255, 174, 40))
-        Dim myBrush2 As New SolidBrush(Color.FromArgb(255, 174, 40))
+        Dim fieldPen As New Pen(cLineColor, 3)
+        Dim formBorderPen As New Pen(cLineColor, 3)
+        Dim clearPen As New Pen(Color.Transparent, 2)
+        Dim titleBrush As New SolidBrush(Color.FromArgb(50, 255, 174, 40))
+        Dim titleTextBrush As New SolidBrush(cLineColor)
 
         'Draw Buddy Window Form
-        MyGraphics.DrawRectangle(myPen2, 1, 1, Size.Width - 3, Size.Height - 3)
-        MyGraphics.FillRectangle(myBrush, 3, 3, Size.Width - 2, 20)
-        Dim myFont As New Font("Franklin Gothic Medium", 8.25, FontStyle.Bold, GraphicsUnit.Point, 0)
-        MyGraphics.DrawString(Text, myFont, myBrush2, 5, 5)
+        MyGraphics.DrawRectangle(formBorderPen, 1, 1, Size.Width - 3, Size.Height - 3)
+        MyGraphics.FillRectangle(titleBrush, 3, 3, Size.Width - 2, 20)
+        Dim titleFont As New Font("Franklin Gothic Medium", 8.25, FontStyle.Bold, GraphicsUnit.Point, 0)
+        MyGraphics.DrawString(Text, titleFont, titleTextBrush, 5, 5)
 
         'Draw Task Bar Divider
-        Dim dividerPen As New Pen(Color.FromArgb(255, 174, 40), 2)
+        Dim dividerPen As New Pen(cLineColor, 2)
         MyGraphics.DrawLine(dividerPen, 0, 23, Size.Width - 2, 23)
 
         'clear gdi memory and elements
-        myPen.Dispose()
-        myPen2.Dispose()
-        taskBarPen.Dispose()
-        myBrush.Dispose()
-        myBrush2.Dispose()
-        myFont.Dispose()
+        fieldPen.Dispose()
+        formBorderPen.Dispose()
+        clearPen.Dispose()
+        titleBrush.Dispose()
+        titleTextBrush.Dispose()
+        titleFont.Dispose()
         dividerPen.Dispose()
     End Sub
 
@@ -274,8 +274,8 @@ Partial Public Class frmMain
     ''' value.
     ''' </summary>
     Private Sub cbRN_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbRN.Click
-        Dim X As String = ""
-        Dim Y As String = ""
+        Dim strSave As String = ""
+        Dim strValue As String = ""
 
         'Only manipulate settings if control is enabled
         If Me.cbRN.Enabled = False Then Exit Sub
@@ -298,17 +298,17 @@ Partial Public Class frmMain
         'Write to INI
         If Loaded = True Then
             'Read INI
-            X = BSRead("general", "savenick")
+            strSave = BSRead("general", "savenick")
             'Check for valid INI
-            If X <> "(none)" Then
+            If strSave <> "(none)" Then
                 'Write New Setting
                 BSWrite("general", "savenick", c10s(Settings.SaveLoginNick))
                 'If supposed to save, make sure there is a nickname
                 If Settings.SaveLoginNick = True Then
                     ' Each key is read before it is written, to confirm it exists; BSRead returns
                     ' "(none)" when it cannot read it.
-                    Y = BSRead("general", "nick")
-                    If Y <> "(none)" Then
+                    strValue = BSRead("general", "nick")
+                    If strValue <> "(none)" Then
                         'Valid INI, Check for valid setting
 
                         'check for valid nick
@@ -331,8 +331,8 @@ Partial Public Class frmMain
                         Exit Sub
                     End If
                 Else
-                    Y = BSRead("general", "nick")
-                    If Y <> "(none)" Then
+                    strValue = BSRead("general", "nick")
+                    If strValue <> "(none)" Then
                         'Valid INI, Check for valid setting
                         BSWrite("general", "nick", "DEF")
                     Else
@@ -358,8 +358,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub cbRP_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbRP.Click
-        Dim X As String = ""
-        Dim Y As String = ""
+        Dim strSave As String = ""
+        Dim strValue As String = ""
 
         'Only manipulate settings if control is enabled
         If Me.cbRP.Enabled = False Then Exit Sub
@@ -380,17 +380,17 @@ Partial Public Class frmMain
         'Write to INI
         If Loaded = True Then
             'Read INI
-            X = BSRead("general", "savepass")
+            strSave = BSRead("general", "savepass")
             'Check for valid INI
-            If X <> "(none)" Then
+            If strSave <> "(none)" Then
                 'Write New Setting
                 BSWrite("general", "savepass", c10s(Settings.SaveLoginPass))
                 'If supposed to save, make sure there is a Password
                 If Settings.SaveLoginPass = True Then
                     ' The password is written to the INI as typed, only if it passes
                     ' Valid_Password.
-                    Y = BSRead("general", "pass")
-                    If Y <> "(none)" Then
+                    strValue = BSRead("general", "pass")
+                    If strValue <> "(none)" Then
                         'Valid INI, Check for valid setting
 
                         'check for valid pass
@@ -411,8 +411,8 @@ Partial Public Class frmMain
                         Exit Sub
                     End If
                 Else
-                    Y = BSRead("general", "pass")
-                    If Y <> "(none)" Then
+                    strValue = BSRead("general", "pass")
+                    If strValue <> "(none)" Then
                         'Valid INI, Check for valid setting
                         BSWrite("general", "pass", "DEF")
                     Else
@@ -438,8 +438,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub cbRS_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbRS.Click
-        Dim X As String = ""
-        Dim Y As String = ""
+        Dim strSave As String = ""
+        Dim strValue As String = ""
 
         'Only manipulate settings if control is enabled
         If Me.cbRS.Enabled = False Then Exit Sub
@@ -460,15 +460,15 @@ Partial Public Class frmMain
         'Write to INI
         If Loaded = True Then
             'Read INI
-            X = BSRead("general", "saveserial")
+            strSave = BSRead("general", "saveserial")
             'Check for valid INI
-            If X <> "(none)" Then
+            If strSave <> "(none)" Then
                 'Write New Setting
                 BSWrite("general", "saveserial", c10s(Settings.SaveLoginSerial))
                 'If supposed to save, make sure there is a Serial
                 If Settings.SaveLoginSerial = True Then
-                    Y = BSRead("general", "serial")
-                    If Y <> "(none)" Then
+                    strValue = BSRead("general", "serial")
+                    If strValue <> "(none)" Then
                         'Valid INI, Check for valid setting
 
                         'check for valid serial
@@ -489,8 +489,8 @@ Partial Public Class frmMain
                         Exit Sub
                     End If
                 Else
-                    Y = BSRead("general", "serial")
-                    If Y <> "(none)" Then
+                    strValue = BSRead("general", "serial")
+                    If strValue <> "(none)" Then
                         'Valid INI, Check for valid setting
                         BSWrite("general", "serial", "DEF")
                     Else
@@ -516,7 +516,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub cbSMI_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbSMI.Click
-        Dim X As String = ""
+        Dim strSave As String = ""
 
         'Only manipulate settings if control is enabled
         If Me.cbSMI.Enabled = False Then Exit Sub
@@ -530,9 +530,9 @@ Partial Public Class frmMain
         'Write Settings to INI
         If Loaded = True Then
             'Read INI
-            X = BSRead("general", "autologin")
+            strSave = BSRead("general", "autologin")
             'Check for valid INI
-            If X <> "(none)" Then
+            If strSave <> "(none)" Then
                 'Write New Setting
                 BSWrite("general", "autologin", c10s(Settings.AutoLogin))
             Else
@@ -548,7 +548,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub cbMaskSerial_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbMaskSerial.Click
-        Dim X As String = ""
+        Dim strSave As String = ""
 
         'Only manipulate settings if control is enabled
         If Me.cbMaskSerial.Enabled = False Then Exit Sub
@@ -567,9 +567,9 @@ Partial Public Class frmMain
         'Write Settings to INI
         If Loaded = True Then
             'Read INI
-            X = BSRead("general", "masksrl")
+            strSave = BSRead("general", "masksrl")
             'Check for valid INI
-            If X <> "(none)" Then
+            If strSave <> "(none)" Then
                 'Write New Setting
                 BSWrite("general", "masksrl", c10s(Settings.MaskSerial))
             Else

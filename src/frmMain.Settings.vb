@@ -23,7 +23,7 @@ Partial Public Class frmMain
             Me.Close()
             Exit Sub
         End If
-        Dim id As String
+        Dim logmsgload As String
         Dim nickload As String = BSRead("general", "nick")
         Dim savenickload As String
         If nickload <> "(none)" Then
@@ -233,9 +233,9 @@ Partial Public Class frmMain
             Me.Close()
             Exit Sub
         End If
-        id = BSRead("general", "logmsg")
-        If id <> "(none)" Then
-            Settings.LogMessages = CBool(id)
+        logmsgload = BSRead("general", "logmsg")
+        If logmsgload <> "(none)" Then
+            Settings.LogMessages = CBool(logmsgload)
         Else
             MsgBox("ls_14 Error: Could not read ""logmsg"" from BuddySettings.ini", MsgBoxStyle.Critical, "Settings Load Error")
             Exits = True

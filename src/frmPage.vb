@@ -85,10 +85,10 @@ Public Class frmPage
 
     Private Sub frmPage_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Dim g As Graphics = e.Graphics
-        Dim formBorderPen As New Pen(Color.FromArgb(255, 174, 40), 3)
-        Dim mainBorderPen As New Pen(Color.FromArgb(255, 174, 40), 2)
+        Dim formBorderPen As New Pen(RenegadeColors.cLineColor, 3)
+        Dim mainBorderPen As New Pen(RenegadeColors.cLineColor, 2)
         Dim titleBrush As New SolidBrush(Color.FromArgb(50, 255, 174, 40))
-        Dim titleTextBrush As New SolidBrush(Color.FromArgb(255, 174, 40))
+        Dim titleTextBrush As New SolidBrush(RenegadeColors.cLineColor)
         Dim titleFont As New Font("Franklin Gothic Medium", 8.25!, FontStyle.Bold, GraphicsUnit.Point, 0)
 
         ' Inset by 1 and shrunk by 3 so the 3-pixel pen stays inside the 400x400 form.
