@@ -1,4 +1,4 @@
-''' <summary>The buddy tree, its refresh, the desktop alert and the buddy menu (the buddy-list issue's jobs).</summary>
+''' <summary>The buddy tree, its refresh, the desktop alert and the buddy menu.</summary>
 Public Module BuddyListTests
     Private Function Names(ByVal f As frmMain, ByVal group As String) As String
         Return String.Join(",", f.tvBuddy.Nodes(group).Nodes.Cast(Of TreeNode).Select(Function(n) n.Name.Substring(3)))

@@ -1,4 +1,4 @@
-''' <summary>Start, the login panel's settings, and the small windows (the build issue's jobs).</summary>
+''' <summary>Start, the login panel's settings, and the small windows.</summary>
 Public Module LoginPanelTests
     Private Const Serial As String = "1111111111111111111111"
 

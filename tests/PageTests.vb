@@ -1,4 +1,4 @@
-''' <summary>Chat pages: open, send, receive and the page window (the chat issue's jobs).</summary>
+''' <summary>Chat pages: open, send, receive and the page window.</summary>
 Public Module PageTests
     Private Function PageFor(ByVal nick As String) As frmPage
         Return Application.OpenForms.OfType(Of frmPage).SingleOrDefault(Function(p) p.ChattingTo = nick)

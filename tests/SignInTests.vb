@@ -1,4 +1,4 @@
-''' <summary>Sign-in and sign-out against the chat-server stand-in (the sign-in issue's jobs).</summary>
+''' <summary>Sign-in and sign-out against the chat-server stand-in.</summary>
 Public Module SignInTests
     Private Const Serial As String = "1111111111111111111111"
 
